@@ -22,7 +22,7 @@ Partial Class xmlViewer
             mPath = FullPath
             ' The reference is the file name without its folder and last extension, e.g.
             ' "C:\rep\a.b.xml" gives "a.b". A name without a dot is kept whole.
-            Dim i As Integer = InStrRev(mPath, "\")
+            Dim i As Integer = InStrRev(mPath, IO.Path.DirectorySeparatorChar)
             mReference = Mid(mPath, i + 1)
             i = InStrRev(mReference, ".")
             If i > 0 Then
