@@ -137,7 +137,7 @@ Partial Class xmlViewer
                 FileView.Navigate("about:blank")
                 Dim DecNeeded As Boolean = False
                 Dim Src As String = File.Path
-                Dim Dest As String = GetPAth(File.Path, DecNeeded)
+                Dim Dest As String = GetPath(File.Path, DecNeeded)
                 ' The file is decrypted only when the "_ENC" copy exists and the plain file is
                 ' absent. Otherwise the plain file is shown directly.
                 If DecNeeded AndAlso Not My.Computer.FileSystem.FileExists(Src) Then
@@ -166,7 +166,7 @@ Partial Class xmlViewer
         LastLoadedFileToBeDeleted = ""
     End Sub
 
-    Public Function GetPAth(ByVal Src As String, ByRef Dec As Boolean) As String
+    Public Function GetPath(ByVal Src As String, ByRef Dec As Boolean) As String
         ' For example, "r.xml" is treated as encrypted when "r.xml_ENC" exists.
         Dim Dest As String = Src & "_ENC"
         If My.Computer.FileSystem.FileExists(Dest) Then
